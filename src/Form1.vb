@@ -78,8 +78,8 @@ Public Class Form1
                 Datum = Format(reader2(1), "yyyy-MM-dd")
 
                 Tijd = Format(reader2(1), "HH:mm:ss")
-                CallSign = String.Format(reader2(2))
-                ' An empty callsign is written as "---" so the field is never blank.
+                CallSign = String.Format("{0}", reader2(2))
+                ' An empty or NULL callsign is written as "---" so the field is never blank.
                 If Len(CallSign) = 0 Then CallSign = "---"
                 Toevoegen = Toevoegen.Replace("'", "''")
                 CallSign = CallSign.Replace("'", "''")
@@ -117,11 +117,15 @@ Public Class Form1
 
 
             End While
+            reader2.Close()
             cmd.Dispose()
             conn.Close()
             Me.Cursor = Cursors.Arrow
             TextBox3.Text = Teller & " records are exported"
         Else
+            reader2.Close()
+            cmd.Dispose()
+            conn.Close()
             MsgBox("No records are exported")
             TextBox3.Text = "No records are exported"
         End If

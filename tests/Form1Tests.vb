@@ -152,10 +152,11 @@ Public Class Form1Tests
                      File.ReadAllText(Path.Combine(Logs, "2014 OfflineSBSlog.csv")))
         Assert.Equal("INSERT IGNORE INTO liveidoffline VALUES ('3C6586','2015-01-01','00:10:00','DLH9X','My ''Spot');" & vbCrLf &
                      "INSERT IGNORE INTO liveidoffline VALUES ('406F1A','2015-03-15','08:30:45','---','My ''Spot');" & vbCrLf &
-                     "INSERT IGNORE INTO liveidoffline VALUES ('484C5A','2015-06-20','14:02:03','KLM56''7','My ''Spot');" & vbCrLf,
+                     "INSERT IGNORE INTO liveidoffline VALUES ('484C5A','2015-06-20','14:02:03','KLM56''7','My ''Spot');" & vbCrLf &
+                     "INSERT IGNORE INTO liveidoffline VALUES ('3C6586','2015-07-01','10:00:00','---','My ''Spot');" & vbCrLf,
                      File.ReadAllText(Path.Combine(Logs, "2015 OfflineSBSlog.csv")))
-        Assert.Equal("4 records are exported", Find("TextBox3").Text)
-        Assert.Equal(4, Find("ProgressBar1").Value)
+        Assert.Equal("5 records are exported", Find("TextBox3").Text)
+        Assert.Equal(5, Find("ProgressBar1").Value)
         Assert.StartsWith("Mail your log files", Said.Last())
     End Sub
 
