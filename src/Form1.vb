@@ -14,7 +14,6 @@ Public Class Form1
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim Karel As New OpenFileDialog
         Dim Direct As New FolderBrowserDialog
         ' Cancelling leaves SelectedPath empty and clears the folder box.
         Direct.ShowDialog()
