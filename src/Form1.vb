@@ -5,11 +5,11 @@ Imports System.Data.SQLite
 Public Class Form1
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim Karel As New OpenFileDialog
+        Dim OpenDialog As New OpenFileDialog
         ' The dialog result is ignored. Cancelling leaves FileName empty, which clears the box,
         ' and the export check then rejects it.
-        Karel.ShowDialog()
-        TextBox1.Text = Karel.FileName
+        OpenDialog.ShowDialog()
+        TextBox1.Text = OpenDialog.FileName
 
     End Sub
 
@@ -46,7 +46,7 @@ Public Class Form1
         cmd.CommandText = "SELECT count(*) from Flights,Aircraft where Aircraft.AircraftID=Flights.AircraftID"
         Dim reader As SQLiteDataReader = cmd.ExecuteReader()
         Dim Number As Integer
-        Dim Toevoegen, Datum, Tijd, CallSign, Location As String
+        Dim ModeS, Datum, Tijd, CallSign, Location As String
         Dim TeLoggen As String
         Dim Year As String
         While reader.Read()
@@ -73,17 +73,17 @@ Public Class Form1
             TextBox3.Text = Teller
             TextBox3.Refresh()
             While reader2.Read()
-                Toevoegen = String.Format(reader2(0))
+                ModeS = String.Format(reader2(0))
                 Datum = Format(reader2(1), "yyyy-MM-dd")
 
                 Tijd = Format(reader2(1), "HH:mm:ss")
                 CallSign = String.Format("{0}", reader2(2))
                 ' An empty or NULL callsign is written as "---" so the field is never blank.
                 If Len(CallSign) = 0 Then CallSign = "---"
-                Toevoegen = Toevoegen.Replace("'", "''")
+                ModeS = ModeS.Replace("'", "''")
                 CallSign = CallSign.Replace("'", "''")
                 If RadioButton1.Checked Then
-                    TeLoggen = "INSERT IGNORE INTO liveidoffline VALUES ('" & Toevoegen & "','" & Datum & "','" & Tijd & "','" & CallSign & "','" & Location & "');"
+                    TeLoggen = "INSERT IGNORE INTO liveidoffline VALUES ('" & ModeS & "','" & Datum & "','" & Tijd & "','" & CallSign & "','" & Location & "');"
                     ' Each statement ends with CR LF, one per line.
                     TeLoggen = TeLoggen & Chr(13) & Chr(10)
                     Year = Format(reader2(1), "yyyy")
@@ -101,7 +101,7 @@ Public Class Form1
                     ' use yyyy-MM-dd (the pickers' CustomFormat). Both bounds are inclusive, and a
                     ' begin date after the end date exports nothing.
                     If Datum >= DateTimePicker1.Text And Datum <= DateTimePicker2.Text Then
-                        TeLoggen = "INSERT IGNORE INTO liveidoffline VALUES ('" & Toevoegen & "','" & Datum & "','" & Tijd & "','" & CallSign & "','" & Location & "');"
+                        TeLoggen = "INSERT IGNORE INTO liveidoffline VALUES ('" & ModeS & "','" & Datum & "','" & Tijd & "','" & CallSign & "','" & Location & "');"
                         TeLoggen = TeLoggen & Chr(13) & Chr(10)
                         Year = Format(reader2(1), "yyyy")
                         File.AppendAllText(TextBox2.Text + "\" & Year & " OfflineSBSlog.csv", TeLoggen)
@@ -133,12 +133,12 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
-        Dim strWait As String
+        Dim strSettings As String
         Dim str As String
-        strWait = Application.StartupPath + "\settings"
+        strSettings = Application.StartupPath + "\settings"
         Dim TextToFile As IO.StreamWriter
         ' CreateText overwrites the whole settings file on every close.
-        TextToFile = IO.File.CreateText(strWait)
+        TextToFile = IO.File.CreateText(strSettings)
         str = BewaarInstellingen()
         TextToFile.Write(str)
         TextToFile.Flush()
@@ -183,21 +183,21 @@ Public Class Form1
         Label4.Visible = False
         ' Setting this fires RadioButton1_CheckedChanged, which keeps the date controls hidden.
         RadioButton1.Checked = True
-        Dim strWait As String
+        Dim strSettings As String
         Dim Teller As Integer = 0
-        strWait = Application.StartupPath + "\settings"
-        If Not IO.File.Exists(strWait) Then
+        strSettings = Application.StartupPath + "\settings"
+        If Not IO.File.Exists(strSettings) Then
 
-            Dim LogFile As IO.FileStream
+            Dim SettingsFile As IO.FileStream
             ' On first run an empty settings file is created and the placeholders are shown.
-            LogFile = IO.File.Create(strWait)
+            SettingsFile = IO.File.Create(strSettings)
             If Len(TextBox1.Text) = 0 Then TextBox1.Text = "Database location not set"
             If Len(TextBox2.Text) = 0 Then TextBox2.Text = "Map for logfiles not set"
             If Len(TextBox4.Text) = 0 Then TextBox4.Text = "Location is Anonymous"
-            LogFile.Close()
+            SettingsFile.Close()
         Else
             Dim read As IO.StreamReader
-            read = IO.File.OpenText(strWait)
+            read = IO.File.OpenText(strSettings)
 
             ' Lees elke Regel van het bestand tot het einde van het bestand.
             While read.Peek >= 0
