@@ -85,7 +85,7 @@ Public Class Form1
                 If RadioButton1.Checked Then
                     TeLoggen = "INSERT IGNORE INTO liveidoffline VALUES ('" & ModeS & "','" & Datum & "','" & Tijd & "','" & CallSign & "','" & Location & "');"
                     ' Each statement ends with CR LF, one per line.
-                    TeLoggen = TeLoggen & Chr(13) & Chr(10)
+                    TeLoggen = TeLoggen & vbCrLf
                     Year = Format(reader2(1), "yyyy")
                     ' One file per year of StartTime, named "yyyy OfflineSBSlog.csv". Lines are
                     ' appended and the file is never truncated, so running the export again writes
@@ -102,7 +102,7 @@ Public Class Form1
                     ' begin date after the end date exports nothing.
                     If Datum >= DateTimePicker1.Text And Datum <= DateTimePicker2.Text Then
                         TeLoggen = "INSERT IGNORE INTO liveidoffline VALUES ('" & ModeS & "','" & Datum & "','" & Tijd & "','" & CallSign & "','" & Location & "');"
-                        TeLoggen = TeLoggen & Chr(13) & Chr(10)
+                        TeLoggen = TeLoggen & vbCrLf
                         Year = Format(reader2(1), "yyyy")
                         File.AppendAllText(TextBox2.Text + "\" & Year & " OfflineSBSlog.csv", TeLoggen)
                         Teller = Teller + 1
@@ -128,7 +128,7 @@ Public Class Form1
             MsgBox("No records are exported")
             TextBox3.Text = "No records are exported"
         End If
-        MsgBox("Mail your log files to logs@mail.example." + Chr(13) + Chr(10) + "Check the size of the files, maybe you have to zip them", vbExclamation)
+        MsgBox("Mail your log files to logs@mail.example." + vbCrLf + "Check the size of the files, maybe you have to zip them", vbExclamation)
 
     End Sub
 
@@ -152,9 +152,9 @@ Public Class Form1
         If Len(TextBox4.Text) = 0 Then TextBox4.Text = "Location is Anonymous"
         ' The line order here (database, folder, location) must match the order Form1_Load reads
         ' back.
-        BewaarInstellingen = TextBox1.Text & Chr(13) & Chr(10)
-        BewaarInstellingen = BewaarInstellingen & TextBox2.Text & Chr(13) & Chr(10)
-        BewaarInstellingen = BewaarInstellingen & TextBox4.Text & Chr(13) & Chr(10)
+        BewaarInstellingen = TextBox1.Text & vbCrLf
+        BewaarInstellingen = BewaarInstellingen & TextBox2.Text & vbCrLf
+        BewaarInstellingen = BewaarInstellingen & TextBox4.Text & vbCrLf
 
     End Function
 
@@ -220,7 +220,7 @@ Public Class Form1
             read.Close()
             read = Nothing
         End If
-        MsgBox("Before you proceed with this program" + Chr(13) + Chr(10) + "make a copy of your Basestation.sqb" + Chr(13) + Chr(10) + Chr(13) + Chr(10) + "To prevent a look-up of Basestation " + Chr(13) + Chr(10) + "it is better to work with a copy", vbCritical)
+        MsgBox("Before you proceed with this program" + vbCrLf + "make a copy of your Basestation.sqb" + vbCrLf + vbCrLf + "To prevent a look-up of Basestation " + vbCrLf + "it is better to work with a copy", vbCritical)
     End Sub
 
     Private Sub Form1_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
